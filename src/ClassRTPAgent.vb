@@ -165,7 +165,7 @@ Public Class ClassRTPAgent
             Exponent = CType(CType(CType(G711Sample >> 4, UInt32), UInt16) - 1, UInt16)
             Mantissa = CType(Mantissa << (Exponent And 15), Short)
         End If
-        If Sign = 128 Then
+        If Sign = 0 Then
             Return CType(-Mantissa, Short)
         Else
             Return Mantissa

@@ -810,11 +810,11 @@ Public Class ClassSosPhone
         Do
             SendMessage(Command, MasterOrSlave, Data)
             OnLog("Sent " & SentName)
-            StartTime = CLng(Timer)
+            StartTime = CLng(DateAndTime.Timer)
             ' Timer counts seconds since midnight and StartTime is rounded to whole seconds, so
             ' each wait lasts roughly mAttemptsTime seconds. DoEvents keeps the form message loop
             ' running while polling.
-            Do While Timer - StartTime < mAttemptsTime And Not Success
+            Do While DateAndTime.Timer - StartTime < mAttemptsTime And Not Success
                 If mStatus = ExpectedStatus Then Success = True
                 Application.DoEvents()
             Loop

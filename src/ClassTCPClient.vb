@@ -70,13 +70,12 @@ Public Class ClassTCPClient
     End Property
 
     ''' <summary>
-    ''' Connecting starts at once, so handlers attached after New can miss the first
+    ''' Connecting waits for TryInitConnection, so the handlers attached after New see the first
     ''' ConnectionSuccesful or ConnectionFailed.
     ''' </summary>
     Public Sub New(ByVal Ip As String, ByVal ControlPort As Integer)
         mHostIP = Ip
         mHostPort = ControlPort.ToString()
-        TryInitConnection()
     End Sub
 
     ''' <summary>
@@ -206,7 +205,6 @@ Public Class ClassTCPClient
 
 
 End Class
-Public Delegate Sub TCPDataReceivedEventHandler(ByVal Sender As Object, ByVal e As TCPDataReceivedEventArgs)
 Public Class TxtEventArgs
     Inherits EventArgs
     Public TxtLog As String

@@ -122,6 +122,7 @@ Public Class frmMain
         ' Add phone to the list of available SOS Phones
         SosPhoneList.Items.Add(mSosPhone.mSosPhone)
         PhoneNumber = PhoneNumber + 1
+        mSosPhone.mSosPhone.TryToConnect()
     End Sub
 
     Private Sub OnConnectionFailed(ByVal sender As Object, ByVal e As EventArgs)

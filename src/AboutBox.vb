@@ -1,0 +1,9 @@
+Public Class AboutBox
+
+    Private Sub AboutBox_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        Me.Text = "About " & My.Application.Info.Title
+        Me.LblTitle.Text = My.Application.Info.Title
+        Me.LblVersion.Text = "Version " & My.Application.Info.Version.ToString
+    End Sub
+
+End Class

@@ -1,0 +1,20 @@
+Namespace My
+
+    ''' <summary>
+    ''' Application settings: frmMain is the main form and closing it ends the program.
+    ''' </summary>
+    Partial Friend Class MyApplication
+
+        Public Sub New()
+            MyBase.New(Global.Microsoft.VisualBasic.ApplicationServices.AuthenticationMode.Windows)
+            Me.IsSingleInstance = False
+            Me.EnableVisualStyles = True
+            Me.ShutdownStyle = Global.Microsoft.VisualBasic.ApplicationServices.ShutdownMode.AfterMainFormCloses
+        End Sub
+
+        Protected Overrides Sub OnCreateMainForm()
+            Me.MainForm = Global.E301ControlDemo.frmMain
+        End Sub
+    End Class
+
+End Namespace
