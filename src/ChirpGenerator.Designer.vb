@@ -133,7 +133,7 @@ Namespace GeneradorChirp
             Me.LblPowerUnit.AutoSize = True
             Me.LblPowerUnit.Location = New System.Drawing.Point(176, 142)
             Me.LblPowerUnit.Name = "LblPowerUnit"
-            Me.LblPowerUnit.Text = "dBFS (peak) at the start"
+            Me.LblPowerUnit.Text = "dBFS"
             '
             'LblDecay
             '
@@ -156,7 +156,7 @@ Namespace GeneradorChirp
             Me.LblDecayUnit.AutoSize = True
             Me.LblDecayUnit.Location = New System.Drawing.Point(176, 182)
             Me.LblDecayUnit.Name = "LblDecayUnit"
-            Me.LblDecayUnit.Text = "s to fall 60 dB"
+            Me.LblDecayUnit.Text = "s (-60 dB)"
             '
             'ChirpGenerator
             '

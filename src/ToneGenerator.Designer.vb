@@ -73,7 +73,7 @@ Namespace GeneradorSinusoidal
             Me.LblPowerUnit.AutoSize = True
             Me.LblPowerUnit.Location = New System.Drawing.Point(186, 62)
             Me.LblPowerUnit.Name = "LblPowerUnit"
-            Me.LblPowerUnit.Text = "dBFS (peak)"
+            Me.LblPowerUnit.Text = "dBFS"
             '
             'ToneGenerator
             '
