@@ -560,7 +560,7 @@ Public Class ClassSosPhone
 
     Private Sub Process_ACK_VOZ_OFF(ByVal MasterOrSlave As Byte)
         mStatus = Status.Received_ACK_VOZ_OFF
-        OnLog("Received ACK_FON_OFF")
+        OnLog("Received ACK_VOZ_OFF")
     End Sub
 
     Private Sub Process_ACK_TON_ON(ByVal MasterOrSlave As Byte)

@@ -186,8 +186,8 @@ Module SosPhone
             Console.WriteLine("Not sent, the program is not connected: " & Describe(Frame.ToArray))
             Exit Sub
         End If
-        Link.GetStream.Write(Frame.ToArray, 0, Frame.Count)
         Console.WriteLine("-> " & Describe(Frame.ToArray))
+        Link.GetStream.Write(Frame.ToArray, 0, Frame.Count)
     End Sub
 
     ''' <summary>
@@ -208,8 +208,10 @@ Module SosPhone
         Dim Name As String = Nothing
         If Not Names.TryGetValue(Frame(1), Name) Then Name = "command " & Frame(1).ToString("X2")
         Dim Text As String = Name
-        If Frame.Length > 4 Then Text &= " handset " & Frame(2).ToString("X2")
-        If Frame.Length > 5 Then Text &= " data " & Hex(Frame, 3, Frame.Length - 5)
+        ' These frames carry no handset byte.
+        Dim DataStart As Integer = If({ENV_ALA, ACK_ENV_ALA, ORD_TST_MAN, RES_TST_MAN}.Contains(Frame(1)), 2, 3)
+        If DataStart = 3 AndAlso Frame.Length > 4 Then Text &= " handset " & Frame(2).ToString("X2")
+        If Frame.Length > DataStart + 2 Then Text &= " data " & Hex(Frame, DataStart, Frame.Length - DataStart - 2)
         If Frame(1) = ORD_ESC_IO AndAlso Frame.Length > 5 Then Text &= " outputs " & Convert.ToString(Frame(3), 2).PadLeft(8, "0"c)
         Return Text
     End Function

@@ -1,0 +1,87 @@
+''' <summary>
+''' Jobs 1 to 3: start and configuration, connection, main window.
+''' </summary>
+Public Class MainWindowTests
+
+    <Fact>
+    Public Sub EachSosLineMakesOnePhoneInFileOrder()
+        Dim Main As frmMain = Start("# comment line", "SOS 127.0.0.21 ""First phone""", "OTHER 1 2", "SOS 127.0.0.22 ""Second phone""")
+        Assert.Equal(2, Main.SosPhoneList.Items.Count)
+        Assert.StartsWith("P_001 -> 127.0.0.21" & vbCrLf & "   First phone" & vbCrLf & "   Not connected", Phone(Main, 0).Name)
+        Assert.Equal("002", Phone(Main, 1).Number)
+        Assert.Equal("127.0.0.22", Phone(Main, 1).IP)
+        Main.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub LineWithWrongFieldCountGivesMessageAndNoPhone()
+        Dim Messages As New List(Of String)
+        Dim Closer As New Timer With {.Interval = 100}
+        AddHandler Closer.Tick, Sub()
+                                    For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(F) Not TypeOf F Is frmMain AndAlso Not TypeOf F Is frmSosPhone AndAlso F.Visible).ToList
+                                        Messages.Add(String.Join(" ", Box.Controls.Cast(Of Control).Select(Function(C) C.Text)) & Box.Text)
+                                        Box.Close()
+                                    Next
+                                End Sub
+        Closer.Start()
+        Dim Main As frmMain = Start("SOS 127.0.0.23", "SOS 127.0.0.24 ""Good phone""")
+        Closer.Stop()
+        Assert.Equal(1, Messages.Count)
+        Assert.Equal(1, Main.SosPhoneList.Items.Count)
+        Assert.Equal("127.0.0.24", Phone(Main, 0).IP)
+        Main.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub PhoneConnectsAndIsListedConnected()
+        Using Fake As New FakePhone("127.0.0.25")
+            Dim Main As frmMain = Connected("127.0.0.25")
+            Assert.True(Phone(Main, 0).Connected)
+            Assert.EndsWith("   Connected", Phone(Main, 0).Name)
+            Assert.Contains("P001-> Connected to IP 127.0.0.25", Main.TBLogger.Text)
+            Main.Hide()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub PhoneNotAnsweringIsRetried()
+        Dim Main As frmMain = Start("SOS 127.0.0.26 ""Absent phone""")
+        WaitForLog(Main, "P001-> Can't connect" & vbCrLf & "P001-> Trying to connect again")
+        WaitFor(Function() Main.TBLogger.Text.Split({"Can't connect"}, StringSplitOptions.None).Length > 2, "a second attempt")
+        Assert.False(Phone(Main, 0).Connected)
+        ' The fake phone comes up: the retries reach it.
+        Using Fake As New FakePhone("127.0.0.26")
+            WaitForLog(Main, "Connected to IP 127.0.0.26")
+        End Using
+        Main.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub LinkClosedByPhoneStopsCommands()
+        Using Fake As New FakePhone("127.0.0.27")
+            Dim Main As frmMain = Connected("127.0.0.27")
+            Fake.Close()
+            WaitForLog(Main, "P001-> Connection terminated by Sos Phone")
+            Assert.False(Phone(Main, 0).Connected)
+            Raise(OpenWindow(Main, 0).BtnToneOFF, "OnClick")
+            Assert.Contains("Can't send message. Sos phone not connected", Main.TBLogger.Text)
+            Assert.Contains("ToneOff failed!", Main.TBLogger.Text)
+            OpenWindow(Main, 0).Hide()
+            Main.Hide()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OpenSosPhoneShowsTheChosenPhoneAndClearLogEmptiesTheLog()
+        Dim Main As frmMain = Start("SOS 127.0.0.28 ""One""", "SOS 127.0.0.29 ""Two""")
+        Assert.False(Main.BtnOpenSosPhone.Enabled)
+        Dim Window As frmSosPhone = OpenWindow(Main, 1)
+        Assert.True(Window.Visible)
+        Assert.Equal("Sos Phone 002->127.0.0.29 [Two]", Window.Text)
+        Window.Hide()
+        Main.BtnClearLog.PerformClick()
+        Assert.Equal("", Main.TBLogger.Text)
+        Main.Hide()
+    End Sub
+
+End Class
