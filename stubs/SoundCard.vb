@@ -1,7 +1,7 @@
 ''' <summary>
 ''' STAND-IN for the PC's sound card, which this machine lacks; compiled into the program. The
 ''' microphone gives silence. The speaker appends what it gets to speaker.wav (8 kHz, 16-bit,
-''' mono) in the working folder, started anew by the program's first sound.
+''' mono) in the working folder, started anew by the program's first sound or when it is missing.
 ''' </summary>
 Public Module SoundCard
 
@@ -21,9 +21,9 @@ Public Module SoundCard
     ''' </summary>
     Public Sub Speaker(ByVal Samples() As Short, ByVal Count As Integer)
         SyncLock mSpeakerLock
-            Using File As New IO.FileStream(SpeakerFile, If(mSpeakerStarted, IO.FileMode.Open, IO.FileMode.Create))
+            Using File As New IO.FileStream(SpeakerFile, If(mSpeakerStarted AndAlso IO.File.Exists(SpeakerFile), IO.FileMode.Open, IO.FileMode.Create))
                 Dim Writer As New IO.BinaryWriter(File)
-                If Not mSpeakerStarted Then
+                If File.Length = 0 Then
                     Writer.Write(Text.Encoding.ASCII.GetBytes("RIFF"))
                     Writer.Write(0)
                     Writer.Write(Text.Encoding.ASCII.GetBytes("WAVEfmt "))
