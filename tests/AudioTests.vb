@@ -67,7 +67,14 @@ Public Class AudioTests
             Freed.Close()
             Phone(Main, 0).AudioOn(P_MAS)
             WaitFor(Function() Packets > Stopped + 10, "packets after a new Audio ON")
-            Phone(Main, 0).AudioOff(P_MAS)
+            ' Closing the audio window is Audio OFF.
+            Audio.Close()
+            Assert.Equal(New Byte() {0, ORD_FON_OFF, P_MAS}, LastFrame(Fake))
+            Assert.False(Audio.Visible)
+            Threading.Thread.Sleep(100)
+            Stopped = Packets
+            Threading.Thread.Sleep(300)
+            Assert.Equal(Stopped, Packets)
             Application.OpenForms.OfType(Of frmTone).Single.Close()
             Echo.Close()
             Main.Hide()

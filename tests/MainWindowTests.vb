@@ -79,8 +79,32 @@ Public Class MainWindowTests
         Assert.True(Window.Visible)
         Assert.Equal("Sos Phone 002->127.0.0.29 [Two]", Window.Text)
         Window.Hide()
+        Main.SosPhoneList.SelectedIndex = 0
+        Raise(Main.SosPhoneList, "OnDoubleClick")
+        Assert.True(Application.OpenForms.OfType(Of frmSosPhone).Single(Function(F) F.mSosPhone Is Phone(Main, 0)).Visible)
         Main.BtnClearLog.PerformClick()
         Assert.Equal("", Main.TBLogger.Text)
+        Main.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub HelpButtonShowsTheAboutBox()
+        Dim Shown As New List(Of AboutBox)
+        Dim Closer As New Timer With {.Interval = 100}
+        AddHandler Closer.Tick, Sub()
+                                    For Each About As AboutBox In Application.OpenForms.OfType(Of AboutBox).Where(Function(F) F.Visible).ToList
+                                        Shown.Add(About)
+                                        About.BtnOK.PerformClick()
+                                    Next
+                                End Sub
+        Closer.Start()
+        Dim Main As frmMain = Start()
+        Dim Help As New ComponentModel.CancelEventArgs
+        Raise(Main, "OnHelpButtonClicked", Help)
+        Closer.Stop()
+        Assert.Single(Shown)
+        Assert.StartsWith("Version ", Shown(0).LblVersion.Text)
+        Assert.True(Help.Cancel)
         Main.Hide()
     End Sub
 
