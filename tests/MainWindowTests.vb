@@ -5,12 +5,15 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub EachSosLineMakesOnePhoneInFileOrder()
-        Dim Main As frmMain = Start("# comment line", "SOS 127.0.0.21 ""First phone""", "OTHER 1 2", "SOS 127.0.0.22 ""Second phone""")
-        Assert.Equal(2, Main.SosPhoneList.Items.Count)
-        Assert.StartsWith("P_001 -> 127.0.0.21" & vbCrLf & "   First phone" & vbCrLf & "   Not connected", Phone(Main, 0).Name)
-        Assert.Equal("002", Phone(Main, 1).Number)
-        Assert.Equal("127.0.0.22", Phone(Main, 1).IP)
-        Main.Hide()
+        Using First As New FakePhone("127.0.0.21"), Second As New FakePhone("127.0.0.22")
+            Dim Main As frmMain = Start("# comment line", "SOS 127.0.0.21 ""First phone""", "OTHER 1 2", "SOS 127.0.0.22 ""Second phone""")
+            Assert.Equal(2, Main.SosPhoneList.Items.Count)
+            Assert.StartsWith("P_001 -> 127.0.0.21" & vbCrLf & "   First phone" & vbCrLf, Phone(Main, 0).Name)
+            Assert.Equal("002", Phone(Main, 1).Number)
+            Assert.Equal("127.0.0.22", Phone(Main, 1).IP)
+            WaitForLog(Main, "P002-> Connected to IP 127.0.0.22")
+            Main.Hide()
+        End Using
     End Sub
 
     <Fact>
@@ -24,12 +27,15 @@ Public Class MainWindowTests
                                     Next
                                 End Sub
         Closer.Start()
-        Dim Main As frmMain = Start("SOS 127.0.0.23", "SOS 127.0.0.24 ""Good phone""")
-        Closer.Stop()
-        Assert.Equal(1, Messages.Count)
-        Assert.Equal(1, Main.SosPhoneList.Items.Count)
-        Assert.Equal("127.0.0.24", Phone(Main, 0).IP)
-        Main.Hide()
+        Using Good As New FakePhone("127.0.0.24")
+            Dim Main As frmMain = Start("SOS 127.0.0.23", "SOS 127.0.0.24 ""Good phone""")
+            Closer.Stop()
+            Assert.Equal(1, Messages.Count)
+            Assert.Equal(1, Main.SosPhoneList.Items.Count)
+            Assert.Equal("127.0.0.24", Phone(Main, 0).IP)
+            WaitForLog(Main, "Connected to IP 127.0.0.24")
+            Main.Hide()
+        End Using
     End Sub
 
     <Fact>
@@ -73,18 +79,24 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub OpenSosPhoneShowsTheChosenPhoneAndClearLogEmptiesTheLog()
-        Dim Main As frmMain = Start("SOS 127.0.0.28 ""One""", "SOS 127.0.0.29 ""Two""")
-        Assert.False(Main.BtnOpenSosPhone.Enabled)
-        Dim Window As frmSosPhone = OpenWindow(Main, 1)
-        Assert.True(Window.Visible)
-        Assert.Equal("Sos Phone 002->127.0.0.29 [Two]", Window.Text)
-        Window.Hide()
-        Main.SosPhoneList.SelectedIndex = 0
-        Raise(Main.SosPhoneList, "OnDoubleClick")
-        Assert.True(Application.OpenForms.OfType(Of frmSosPhone).Single(Function(F) F.mSosPhone Is Phone(Main, 0)).Visible)
-        Main.BtnClearLog.PerformClick()
-        Assert.Equal("", Main.TBLogger.Text)
-        Main.Hide()
+        Using One As New FakePhone("127.0.0.28"), Two As New FakePhone("127.0.0.29")
+            Dim Main As frmMain = Start("SOS 127.0.0.28 ""One""", "SOS 127.0.0.29 ""Two""")
+            Assert.False(Main.BtnOpenSosPhone.Enabled)
+            Dim Window As frmSosPhone = OpenWindow(Main, 1)
+            Assert.True(Window.Visible)
+            Assert.Equal("Sos Phone 002->127.0.0.29 [Two]", Window.Text)
+            Window.Hide()
+            Main.SosPhoneList.SelectedIndex = 0
+            Raise(Main.SosPhoneList, "OnDoubleClick")
+            Window = Application.OpenForms.OfType(Of frmSosPhone).Single(Function(F) F.mSosPhone Is Phone(Main, 0))
+            Assert.True(Window.Visible)
+            Window.Hide()
+            WaitForLog(Main, "P001-> Connected to IP 127.0.0.28")
+            WaitForLog(Main, "P002-> Connected to IP 127.0.0.29")
+            Main.BtnClearLog.PerformClick()
+            Assert.Equal("", Main.TBLogger.Text)
+            Main.Hide()
+        End Using
     End Sub
 
     <Fact>

@@ -26,10 +26,10 @@ Public Class PhoneWindowTests
             Click(Window.BtnAudioOff)
             Assert.Equal(New Byte() {0, ORD_FON_OFF, P_MAS}, LastFrame(Fake))
             Assert.False(Audio.Visible)
-            Assert.Contains("P001-> Received ACK_FON_OFF Audio closed", Main.TBLogger.Text)
+            WaitForLog(Main, "P001-> Received ACK_FON_OFF Audio closed")
             Fake.Reply = Function(F) New Byte() {0, ACK_FON_OFF, F(2), FON_OFF_FAIL}
             Click(Window.BtnAudioOff)
-            Assert.Contains("Received ACK_FON_OFF Audio NOT closed", Main.TBLogger.Text)
+            WaitForLog(Main, "Received ACK_FON_OFF Audio NOT closed")
             Window.Hide()
             Main.Hide()
         End Using
@@ -48,8 +48,8 @@ Public Class PhoneWindowTests
             Assert.Equal(New Byte() {0, ORD_ECO_ON, 0}, LastFrame(Fake))
             Click(Window.Btn_ECO_OFF)
             Assert.Equal(New Byte() {0, ORD_ECO_OFF, 0}, LastFrame(Fake))
-            Assert.Contains("Received ACK_ECO_ON", Main.TBLogger.Text)
-            Assert.Contains("Received ACK_ECO_OFF", Main.TBLogger.Text)
+            WaitForLog(Main, "Received ACK_ECO_ON")
+            WaitForLog(Main, "Received ACK_ECO_OFF")
             Window.SliderVolOut.Value = 5
             Raise(Window.SliderVolOut, "OnMouseUp", New MouseEventArgs(MouseButtons.Right, 1, 0, 0, 0))
             Assert.Equal(New Byte() {0, ORD_ECO_OFF, 0}, LastFrame(Fake))
@@ -107,7 +107,7 @@ Public Class PhoneWindowTests
             Click(Window.BtnToneOFF)
             Assert.Equal(New Byte() {0, ORD_TON_OFF, P_MAS}, LastFrame(Fake))
             For Each Line As String In {"Received ACK_VOZ_ON", "Received ACK_VOZ_OFF", "Received ACK_TON_ON", "Received ACK_TON_OFF"}
-                Assert.Contains(Line, Main.TBLogger.Text)
+                WaitForLog(Main, Line)
             Next
             Assert.DoesNotContain("failed", Main.TBLogger.Text)
             Window.Hide()
@@ -174,6 +174,7 @@ Public Class PhoneWindowTests
             Assert.Contains("User call from slave phone", Main.TBLogger.Text)
             Fake.Send(New Byte() {0, DEM_SER, P_MAS})
             WaitFor(Function() Window.lblIncomingCall.Text = "Service incoming Call !", "service call")
+            WaitFor(Function() Fake.Frames.Count = 2, "ACK_DEM_SER")
             Assert.Equal(New Byte() {0, ACK_DEM_SER, P_MAS, 0}, LastFrame(Fake))
             Assert.True(Window.ChkMaster.Checked)
             Click(Window.BtnAudioOn)
