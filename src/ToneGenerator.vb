@@ -8,11 +8,6 @@ Namespace GeneradorSinusoidal
 
         Private Const SampleRate As Double = 8000
 
-        Private mFrequency As Double = 1000
-        ''' <summary>
-        ''' Peak amplitude for the control's starting level of 0 dBFS.
-        ''' </summary>
-        Private mAmplitude As Double = Short.MaxValue
         Private mPhase As Double
 
         Public Property Power() As Integer
@@ -24,22 +19,16 @@ Namespace GeneradorSinusoidal
             End Set
         End Property
 
-        Private Sub NudFrequency_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles NudFrequency.ValueChanged
-            Me.mFrequency = Me.NudFrequency.Value
-        End Sub
-
-        Private Sub NudPower_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles NudPower.ValueChanged
-            Me.mAmplitude = Short.MaxValue * 10 ^ (Me.NudPower.Value / 20)
-        End Sub
-
         ''' <summary>
         ''' The next Count samples of the tone.
         ''' </summary>
         Public Function NextSamples(ByVal Count As Integer) As Short()
             Dim Samples(Count - 1) As Short
+            Dim Frequency As Double = Me.NudFrequency.Value
+            Dim Amplitude As Double = Short.MaxValue * 10 ^ (Me.NudPower.Value / 20)
             For I As Integer = 0 To Count - 1
-                Samples(I) = CShort(Me.mAmplitude * Math.Sin(Me.mPhase))
-                Me.mPhase = (Me.mPhase + 2 * Math.PI * Me.mFrequency / SampleRate) Mod (2 * Math.PI)
+                Samples(I) = CShort(Amplitude * Math.Sin(Me.mPhase))
+                Me.mPhase = (Me.mPhase + 2 * Math.PI * Frequency / SampleRate) Mod (2 * Math.PI)
             Next
             Return Samples
         End Function
