@@ -257,14 +257,10 @@ Module SosPhone
             Select Case Words(0)
                 Case "call"
                     Send(If(Words.Contains("service"), DEM_SER, DEM_USE), Handset)
-                Case "door"
-                    DoorAlarm(H) = SetOn
-                    Send(ENV_ALA, 255, StatusByte(Master), StatusByte(Slave))
-                Case "battery"
-                    LowBattery = SetOn
-                    Send(ENV_ALA, 255, StatusByte(Master), StatusByte(Slave))
-                Case "power"
-                    PowerFail = SetOn
+                Case "door", "battery", "power"
+                    If Words(0) = "door" Then DoorAlarm(H) = SetOn
+                    If Words(0) = "battery" Then LowBattery = SetOn
+                    If Words(0) = "power" Then PowerFail = SetOn
                     Send(ENV_ALA, 255, StatusByte(Master), StatusByte(Slave))
                 Case "inputs"
                     Inputs = CByte(Words(1))
