@@ -148,6 +148,9 @@ Public Class ClassTCPClient
                 ' Data is always the whole 101-byte buffer; only the first Size bytes are valid.
                 OnDataReceived(Temp, Contador)
                 Application.DoEvents()
+            Catch ioException As IOException When TypeOf ioException.InnerException Is Threading.ThreadAbortException
+                ' Disconnect aborted this thread during Read: the program's own end, not the phone's.
+                Exit Do
             Catch ioException As IOException
 
                 SocketException = ioException.InnerException

@@ -145,7 +145,7 @@ Public Class frmMain
         If Me.TBLogger.InvokeRequired Then
             Dim d As New TBLoggerUpdateCallBack(AddressOf TBLoggerUpdate)
             ' Invoke blocks the calling thread until the text is appended on the UI thread.
-            Me.Invoke(d, New Object() {(S)})
+            Me.TBLogger.Invoke(d, New Object() {(S)})
         Else
             Me.TBLogger.AppendText(S)
         End If

@@ -19,7 +19,8 @@ Public Class MainWindowTests
     <Fact>
     Public Sub LineWithWrongFieldCountGivesMessageAndNoPhone()
         Dim Messages As New List(Of String)
-        Dim Closer As New Timer With {.Interval = 100}
+        ' The box stays up long enough for the first phone's log line to arrive from its thread.
+        Dim Closer As New Timer With {.Interval = 1000}
         AddHandler Closer.Tick, Sub()
                                     For Each Box As Form In Application.OpenForms.Cast(Of Form).Where(Function(F) Not TypeOf F Is frmMain AndAlso Not TypeOf F Is frmSosPhone AndAlso F.Visible).ToList
                                         Messages.Add(String.Join(" ", Box.Controls.Cast(Of Control).Select(Function(C) C.Text)) & Box.Text)
@@ -27,13 +28,13 @@ Public Class MainWindowTests
                                     Next
                                 End Sub
         Closer.Start()
-        Using Good As New FakePhone("127.0.0.24")
-            Dim Main As frmMain = Start("SOS 127.0.0.23", "SOS 127.0.0.24 ""Good phone""")
+        Using Good As New FakePhone("127.0.0.24"), Last As New FakePhone("127.0.0.30")
+            Dim Main As frmMain = Start("SOS 127.0.0.24 ""Good phone""", "SOS 127.0.0.23", "SOS 127.0.0.30 ""Last phone""")
             Closer.Stop()
             Assert.Equal(1, Messages.Count)
-            Assert.Equal(1, Main.SosPhoneList.Items.Count)
-            Assert.Equal("127.0.0.24", Phone(Main, 0).IP)
-            WaitForLog(Main, "Connected to IP 127.0.0.24")
+            Assert.Equal({"127.0.0.24", "127.0.0.30"}, {Phone(Main, 0).IP, Phone(Main, 1).IP})
+            Assert.Contains("P001-> Connected to IP 127.0.0.24", Main.TBLogger.Text)
+            WaitForLog(Main, "P002-> Connected to IP 127.0.0.30")
             Main.Hide()
         End Using
     End Sub
@@ -60,6 +61,22 @@ Public Class MainWindowTests
             WaitForLog(Main, "Connected to IP 127.0.0.26")
         End Using
         Main.Hide()
+    End Sub
+
+    <Fact>
+    Public Sub FailedPingReconnects()
+        Using Fake As New FakePhone("127.0.0.31")
+            Dim Main As frmMain = Connected("127.0.0.31")
+            Dim Link As Object = GetType(ClassSosPhone).GetField("_mTCPClient", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Phone(Main, 0))
+            Dim Pinger As Object = GetType(ClassTCPClient).GetField("_mPingClient", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Link)
+            Dim Failed As Object = Activator.CreateInstance(GetType(Net.NetworkInformation.PingCompletedEventArgs), Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {New Net.NetworkInformation.PingException("No reply"), False, Nothing, Nothing}, Nothing)
+            GetType(Net.NetworkInformation.Ping).GetMethod("OnPingCompleted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Pinger, {Failed})
+            WaitForLog(Main, "P001-> Can't connect" & vbCrLf & "P001-> Trying to connect again" & vbCrLf & "P001-> Connected to IP 127.0.0.31")
+            Threading.Thread.Sleep(500)
+            Assert.True(Phone(Main, 0).Connected)
+            Assert.DoesNotContain("terminated", Main.TBLogger.Text)
+            Main.Hide()
+        End Using
     End Sub
 
     <Fact>
