@@ -65,13 +65,13 @@ Public Class MainWindowTests
 
     <Fact>
     Public Sub FailedPingReconnects()
-        Using Fake As New FakePhone("127.0.0.31")
-            Dim Main As frmMain = Connected("127.0.0.31")
+        Using Fake As New FakePhone("127.0.0.42")
+            Dim Main As frmMain = Connected("127.0.0.42")
             Dim Link As Object = GetType(ClassSosPhone).GetField("_mTCPClient", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Phone(Main, 0))
             Dim Pinger As Object = GetType(ClassTCPClient).GetField("_mPingClient", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Link)
             Dim Failed As Object = Activator.CreateInstance(GetType(Net.NetworkInformation.PingCompletedEventArgs), Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {New Net.NetworkInformation.PingException("No reply"), False, Nothing, Nothing}, Nothing)
             GetType(Net.NetworkInformation.Ping).GetMethod("OnPingCompleted", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Pinger, {Failed})
-            WaitForLog(Main, "P001-> Can't connect" & vbCrLf & "P001-> Trying to connect again" & vbCrLf & "P001-> Connected to IP 127.0.0.31")
+            WaitForLog(Main, "P001-> Can't connect" & vbCrLf & "P001-> Trying to connect again" & vbCrLf & "P001-> Connected to IP 127.0.0.42")
             Threading.Thread.Sleep(500)
             Assert.True(Phone(Main, 0).Connected)
             Assert.DoesNotContain("terminated", Main.TBLogger.Text)
