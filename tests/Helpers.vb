@@ -121,9 +121,9 @@ Public Module Program
     End Function
 
     ''' <summary>
-    ''' Raises a control's event as a mouse would, through its protected On method.
+    ''' Raises a control's event as a mouse would, or another object's, through its protected On method.
     ''' </summary>
-    Public Sub Raise(ByVal Target As Control, ByVal OnMethod As String, Optional ByVal Args As EventArgs = Nothing)
+    Public Sub Raise(ByVal Target As Object, ByVal OnMethod As String, Optional ByVal Args As EventArgs = Nothing)
         Dim Method As Reflection.MethodInfo = GetType(Control).GetMethod(OnMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         If Method Is Nothing Then Method = Target.GetType.GetMethod(OnMethod, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
         Method.Invoke(Target, {If(Args, EventArgs.Empty)})
