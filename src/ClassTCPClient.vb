@@ -98,6 +98,12 @@ Public Class ClassTCPClient
 
             Else
                 mTimerPing.Stop()
+                ' The failed attempt's socket is ended and closed before the next one is built.
+                Try
+                    mTcpClient.EndConnect(Ar)
+                Catch ex As SocketException
+                End Try
+                mTcpClient.Close()
                 OnConnectionFailed()
                 TryInitConnection()
 
@@ -121,6 +127,8 @@ Public Class ClassTCPClient
         mReceivingThread.Abort()
         mTimerPing.Stop()
         mStream.Close()
+        ' SendData writes nothing until a new connection brings a new stream.
+        mStream = Nothing
         mTcpClient.Close()
 
     End Sub
@@ -153,10 +161,11 @@ Public Class ClassTCPClient
                 Exit Do
             Catch ioException As IOException
 
-                SocketException = ioException.InnerException
+                ' The inner exception is not always a socket error, and may be missing.
+                SocketException = TryCast(ioException.InnerException, Net.Sockets.SocketException)
 
-                Console.WriteLine("ErrorCode: " + SocketException.ErrorCode.ToString)
-                Console.WriteLine("ERROR: " + SocketException.ToString)
+                If SocketException IsNot Nothing Then Console.WriteLine("ErrorCode: " + SocketException.ErrorCode.ToString)
+                Console.WriteLine("ERROR: " + ioException.ToString)
 
                 OnConnectionTerminated()
                 Exit Do

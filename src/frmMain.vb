@@ -39,12 +39,14 @@ Public Class frmMain
     End Sub
 
     Private Sub SosPhoneList_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles SosPhoneList.Click
-        ' Enable button
-        Me.BtnOpenSosPhone.Enabled = True
+        ' Enable button once a phone is selected; a click on empty space leaves SelectedIndex -1
+        Me.BtnOpenSosPhone.Enabled = SosPhoneList.SelectedIndex >= 0
     End Sub
 
     Private Sub SosPhoneList_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles SosPhoneList.DoubleClick
         ' SelectedIndex is 0-based and the Collection is 1-based, so list index 0 maps to Item(1).
+        ' A double click on empty space with no phone selected opens nothing.
+        If SosPhoneList.SelectedIndex < 0 Then Exit Sub
         SosPhoneWindows.Item(SosPhoneList.SelectedIndex + 1).Show()
         SosPhoneWindows.Item(SosPhoneList.SelectedIndex + 1).Activate()
     End Sub
@@ -93,7 +95,7 @@ Public Class frmMain
                     End If
 
                 Catch ex As Microsoft.VisualBasic.FileIO.MalformedLineException
-                    If Not Mid(strDemoFields(0), 1, 1) = "#" Then
+                    If Not Mid(MyReader.ErrorLine, 1, 1) = "#" Then
                         MsgBox("Configuration file. Syntax error: " & ex.Message)
                     End If
                 End Try

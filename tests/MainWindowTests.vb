@@ -56,6 +56,10 @@ Public Class MainWindowTests
         WaitForLog(Main, "P001-> Can't connect" & vbCrLf & "P001-> Trying to connect again")
         WaitFor(Function() Main.TBLogger.Text.Split({"Can't connect"}, StringSplitOptions.None).Length > 2, "a second attempt")
         Assert.False(Phone(Main, 0).Connected)
+        ' Each failed attempt closes its socket.
+        Dim Files As Integer = IO.Directory.GetFiles("/proc/self/fd").Length
+        WaitFor(Function() Main.TBLogger.Text.Split({"Can't connect"}, StringSplitOptions.None).Length > 42, "forty more attempts")
+        Assert.InRange(IO.Directory.GetFiles("/proc/self/fd").Length - Files, -10, 10)
         ' The fake phone comes up: the retries reach it.
         Using Fake As New FakePhone("127.0.0.26")
             WaitForLog(Main, "Connected to IP 127.0.0.26")
@@ -80,6 +84,21 @@ Public Class MainWindowTests
     End Sub
 
     <Fact>
+    Public Sub DisconnectedLinkWritesNothing()
+        Using Fake As New FakePhone("127.0.0.44")
+            Dim Link As New ClassTCPClient("127.0.0.44", 3000)
+            Dim Up As Boolean
+            AddHandler Link.ConnectionSuccesful, Sub() Up = True
+            Link.TryInitConnection()
+            WaitFor(Function() Up, "the connection")
+            Link.Disconnect()
+            Link.SendData(New Byte() {0, ORD_TON_OFF, P_MAS})
+            Threading.Thread.Sleep(200)
+            Assert.Empty(Fake.Frames)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub LinkClosedByPhoneStopsCommands()
         Using Fake As New FakePhone("127.0.0.27")
             Dim Main As frmMain = Connected("127.0.0.27")
@@ -99,6 +118,11 @@ Public Class MainWindowTests
         Using One As New FakePhone("127.0.0.28"), Two As New FakePhone("127.0.0.29")
             Dim Main As frmMain = Start("SOS 127.0.0.28 ""One""", "SOS 127.0.0.29 ""Two""")
             Assert.False(Main.BtnOpenSosPhone.Enabled)
+            ' A click or a double click on empty space, with no phone selected, opens nothing.
+            Raise(Main.SosPhoneList, "OnClick")
+            Assert.False(Main.BtnOpenSosPhone.Enabled)
+            Raise(Main.SosPhoneList, "OnDoubleClick")
+            Assert.DoesNotContain(Application.OpenForms.OfType(Of frmSosPhone), Function(F) F.Visible)
             Dim Window As frmSosPhone = OpenWindow(Main, 1)
             Assert.True(Window.Visible)
             Assert.Equal("Sos Phone 002->127.0.0.29 [Two]", Window.Text)
