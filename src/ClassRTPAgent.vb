@@ -25,6 +25,9 @@ Public Class ClassRTPAgent
     Private mInputFIFO(FIFOSize) As BuffStruct
     Private mFIFOWritePointer As Integer = -1
     Private mFIFOReadPointer As Integer = -1
+    ' Packets written and not yet read; both pointers and this count change under mFIFOLock.
+    Private mFIFOCount As Integer
+    Private ReadOnly mFIFOLock As New Object
 
     Sub New(ByVal DestinationIP As String, ByVal DestinationPort As Integer, ByVal LocalPort As Integer)
         ' Sets the destination IP and port and local port
@@ -73,6 +76,9 @@ Public Class ClassRTPAgent
     Public Property LocalPort() As Integer
         Set(ByVal value As Integer)
             Me.mLocalPort = value
+            ' The reception thread goes on with the client bound to the new port.
+            Me.mUdpClient.Close()
+            Me.mUdpClient = New UdpClient(mLocalPort)
         End Set
         Get
             Return Me.mLocalPort
@@ -183,15 +189,21 @@ Public Class ClassRTPAgent
                 ' Packet reception
                 recBuffer = Me.mUdpClient.Receive(from)
 
-                ' Writes the packet to the FIFO
-                mFIFOWritePointer = mFIFOWritePointer + 1
-                If mFIFOWritePointer = FIFOSize Then mFIFOWritePointer = 0
-                Me.mInputFIFO(mFIFOWritePointer).Data = recBuffer
+                ' Writes the packet to the FIFO; a packet shorter than a whole audio packet, or
+                ' one that finds the FIFO full of unread packets, is dropped
+                SyncLock mFIFOLock
+                    If recBuffer.Length >= HeaderLength + AudioPacketLength And mFIFOCount < FIFOSize Then
+                        mFIFOWritePointer = mFIFOWritePointer + 1
+                        If mFIFOWritePointer = FIFOSize Then mFIFOWritePointer = 0
+                        Me.mInputFIFO(mFIFOWritePointer).Data = recBuffer
+                        mFIFOCount = mFIFOCount + 1
 
-                If mFIFOWritePointer = FIFOSize / 2 And mFIFOReadPointer = -1 Then
-                    ' Sets the read pointer if it was not already set
-                    mFIFOReadPointer = 0
-                End If
+                        If mFIFOWritePointer = FIFOSize / 2 And mFIFOReadPointer = -1 Then
+                            ' Sets the read pointer if it was not already set
+                            mFIFOReadPointer = 0
+                        End If
+                    End If
+                End SyncLock
             Catch ex As Exception
                 Console.WriteLine("Packet reception error")
             End Try
@@ -206,7 +218,7 @@ Public Class ClassRTPAgent
         CreateRTPHeader(Me.mOutputBuffer.Data, Me.mSequence, Me.mTimestamp)
 
         ' Formats the audio packet starting from the PCM samples.
-        For I As Integer = 0 To AudioPacketLength Step 1
+        For I As Integer = 0 To AudioPacketLength - 1 Step 1
             Me.mOutputBuffer.Data(I + HeaderLength) = PCM_to_G711_A((AudioPCM(I)))
         Next
 
@@ -222,26 +234,29 @@ Public Class ClassRTPAgent
         ' Reads the oldest packet from the FIFO
 
         Dim I As Integer
-        Dim LastPacketPCM() As Short = New Short(AudioPacketLength) {}
+        Dim LastPacketPCM() As Short = New Short(AudioPacketLength - 1) {}
 
-        If Not (Me.mFIFOReadPointer = -1) Then
+        SyncLock mFIFOLock
+            If Not (Me.mFIFOReadPointer = -1) And mFIFOCount > 0 Then
 
-            ' Converts the packet from G711-A
-            For I = 0 To AudioPacketLength - 1 Step 1
-                LastPacketPCM(I) = G711_A_to_PCM(Me.mInputFIFO(Me.mFIFOReadPointer).Data(I + HeaderLength))
-            Next
+                ' Converts the packet from G711-A
+                For I = 0 To AudioPacketLength - 1 Step 1
+                    LastPacketPCM(I) = G711_A_to_PCM(Me.mInputFIFO(Me.mFIFOReadPointer).Data(I + HeaderLength))
+                Next
 
-            ' Increments the read pointer
-            mFIFOReadPointer = mFIFOReadPointer + 1
-            If mFIFOReadPointer = FIFOSize Then mFIFOReadPointer = 0
-            Return LastPacketPCM
-        Else
-            ' Pads with silence if the packet reception is unavailable
-            For I = 0 To AudioPacketLength - 1 Step 1
-                LastPacketPCM(I) = 0
-            Next
-            Return LastPacketPCM
-        End If
+                ' Increments the read pointer
+                mFIFOReadPointer = mFIFOReadPointer + 1
+                If mFIFOReadPointer = FIFOSize Then mFIFOReadPointer = 0
+                mFIFOCount = mFIFOCount - 1
+                Return LastPacketPCM
+            Else
+                ' Pads with silence if the packet reception is unavailable or every packet is read
+                For I = 0 To AudioPacketLength - 1 Step 1
+                    LastPacketPCM(I) = 0
+                Next
+                Return LastPacketPCM
+            End If
+        End SyncLock
     End Function
 
 End Class

@@ -50,12 +50,11 @@ Public Class frmAudio
     End Sub
 
     ''' <summary>
-    ''' Runs on a thread pool thread. SendAudioPacket reads samples 0 To PacketLength, so the
-    ''' packet array has PacketLength + 1 elements, like the one ReceivedAudioPacket returns.
+    ''' Runs on a thread pool thread.
     ''' </summary>
     Private Sub AudioTimer_Elapsed(ByVal sender As Object, ByVal e As System.Timers.ElapsedEventArgs) Handles AudioTimer.Elapsed
         Dim Signals As New List(Of Short())
-        Dim Packet(PacketLength) As Short
+        Dim Packet(PacketLength - 1) As Short
         Dim Tone As frmTone = mToneWindow
         Dim Chirp As frmChirp = mChirpWindow
         Signals.Add(SoundCard.Microphone(PacketLength))

@@ -14,9 +14,9 @@ Public Class AudioTests
 
     <Fact>
     Public Sub G711PacketsKeepSignAndLevelOverLoopback()
-        Dim Original() As Short = Enumerable.Range(0, 161).Select(Function(I) CShort({1000, -1000, 20000, -20000, 5, -5, 32767, -32768}(I Mod 8))).ToArray
+        Dim Original() As Short = Enumerable.Range(0, 160).Select(Function(I) CShort({1000, -1000, 20000, -20000, 5, -5, 32767, -32768}(I Mod 8))).ToArray
         Using Sender As New ClassRTPAgent("127.0.0.1", 21901, 21900), Receiver As New ClassRTPAgent("127.0.0.1", 21900, 21901)
-            Assert.Equal(New Short(160) {}, Receiver.ReceivedAudioPacket())
+            Assert.Equal(New Short(159) {}, Receiver.ReceivedAudioPacket())
             For Packet As Integer = 1 To 10
                 Sender.SendAudioPacket(Original)
                 Threading.Thread.Sleep(20)
@@ -27,6 +27,24 @@ Public Class AudioTests
                 Assert.Equal(Math.Sign(Original(I)), Math.Sign(Decoded(I)))
                 Assert.InRange(Math.Abs(CInt(Decoded(I)) - Original(I)), 0, Math.Abs(CInt(Original(I))) \ 16 + 16)
             Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ShortPacketsAreDroppedAndTheFifoNeitherOverwritesNorReplays()
+        Using Sender As New ClassRTPAgent("127.0.0.1", 21903, 21902), Receiver As New ClassRTPAgent("127.0.0.1", 21902, 21903), Raw As New Net.Sockets.UdpClient
+            For Packet As Integer = 1 To 9
+                Raw.Send(New Byte(99) {}, 100, "127.0.0.1", 21903)
+            Next
+            Threading.Thread.Sleep(200)
+            Assert.Equal(New Short(159) {}, Receiver.ReceivedAudioPacket())
+            ' Twenty packets, each at its own level, reach a FIFO of sixteen with no read between.
+            For Packet As Integer = 1 To 20
+                Sender.SendAudioPacket(Enumerable.Repeat(CShort(Packet * 1000), 160).ToArray)
+            Next
+            Threading.Thread.Sleep(200)
+            Dim Levels() As Integer = Enumerable.Range(1, 17).Select(Function(I) CInt(Receiver.ReceivedAudioPacket()(0))).ToArray
+            Assert.Equal(Enumerable.Range(1, 16).Concat({0}), Levels.Select(Function(Level) CInt(Math.Round(Level / 1000))))
         End Using
     End Sub
 
