@@ -78,7 +78,7 @@ Public Class ClassSosPhone
     Private Const mRTPPort As Integer = 6666
     Private Const mCTRLPort As Integer = 3000
     ''' <summary>
-    ''' Seconds, because it is compared with the VB Timer function.
+    ''' Seconds, because it is compared with the seconds elapsed on the Stopwatch timestamp.
     ''' </summary>
     Private Const mAttemptsTime As Integer = 5
     ''' <summary>
@@ -325,6 +325,7 @@ Public Class ClassSosPhone
         ReactivationTimer.Interval = mAudioReactivationTime
         ReactivationTimer.Enabled = False
         ReactivationTimer.AutoReset = True
+        ReactivationTimer.SynchronizingObject = AudioWindow
         mUpdatedAlarms = False
         mTCPClient = New ClassTCPClient(mIp, mCTRLPort)
     End Sub
@@ -653,9 +654,9 @@ Public Class ClassSosPhone
     Public Sub AudioOn(ByVal MasterOrSlave As Byte)
         Dim LocalIP As System.Net.IPAddress
         Dim IPBytes(3) As Byte
-        ' Only the first address of the local host entry is used, and its first four bytes are
-        ' sent.
-        LocalIP = System.Net.Dns.GetHostEntry(System.Net.Dns.GetHostName()).AddressList(0)
+        ' Only the first IPv4 address of the local host entry is used, since the phone takes four
+        ' address bytes.
+        LocalIP = System.Net.Dns.GetHostEntry(System.Net.Dns.GetHostName()).AddressList.First(Function(A) A.AddressFamily = System.Net.Sockets.AddressFamily.InterNetwork)
         IPBytes = LocalIP.GetAddressBytes()
         ' 85 and 85 make port 85 * 256 + 85 = 21845, the same number passed to AudioStart below.
         ' ORD_FON_ON data is the four local IP bytes plus two port bytes, giving an 11-byte frame.
@@ -810,11 +811,11 @@ Public Class ClassSosPhone
         Do
             SendMessage(Command, MasterOrSlave, Data)
             OnLog("Sent " & SentName)
-            StartTime = CLng(DateAndTime.Timer)
-            ' Timer counts seconds since midnight and StartTime is rounded to whole seconds, so
-            ' each wait lasts roughly mAttemptsTime seconds. DoEvents keeps the form message loop
-            ' running while polling.
-            Do While DateAndTime.Timer - StartTime < mAttemptsTime And Not Success
+            StartTime = Stopwatch.GetTimestamp()
+            ' The Stopwatch timestamp does not restart at midnight as the VB Timer does, so each
+            ' wait lasts mAttemptsTime seconds. DoEvents keeps the form message loop running while
+            ' polling.
+            Do While (Stopwatch.GetTimestamp() - StartTime) / Stopwatch.Frequency < mAttemptsTime And Not Success
                 If mStatus = ExpectedStatus Then Success = True
                 Application.DoEvents()
             Loop
@@ -832,9 +833,9 @@ Public Class ClassSosPhone
     End Function
 
     ''' <summary>
-    ''' Elapsed comes from System.Timers.Timer with no SynchronizingObject set, so it runs on a
-    ''' thread-pool thread. A successful resend restores the previous mStatus, so the periodic
-    ''' FON_ON does not leave it at Received_ACK_FON_ON.
+    ''' Elapsed runs on the audio window's thread, the one that sends every other command, through
+    ''' the timer's SynchronizingObject. A successful resend restores the previous mStatus, so the
+    ''' periodic FON_ON does not leave it at Received_ACK_FON_ON.
     ''' </summary>
     Private Sub ReactivationTimer_Elapsed(ByVal Sender As Object, ByVal E As System.Timers.ElapsedEventArgs) Handles ReactivationTimer.Elapsed
         Dim SavedStatus As Status
@@ -848,9 +849,10 @@ Public Class ClassSosPhone
         AudioOff(AudioWindow.MasterOrSlave)
         AudioWindow.AudioStop()
         AudioWindow.Hide()
-        ' The close is cancelled and the form only hidden, so the single frmAudio created with
-        ' this object is never disposed and can be shown again by AudioOn.
-        e.Cancel = True
+        ' The user's close is cancelled and the form only hidden, so the single frmAudio created
+        ' with this object is not disposed and can be shown again by AudioOn. Any other close,
+        ' such as the application's exit, goes ahead.
+        e.Cancel = e.CloseReason = CloseReason.UserClosing
     End Sub
 
     Private Sub AudioWindow_Log(ByVal Text As String) Handles AudioWindow.Log

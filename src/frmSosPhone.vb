@@ -164,12 +164,13 @@ Public Class frmSosPhone
     End Sub
 
     ''' <summary>
-    ''' Closing only hides the window and cancels the close, so this form and its mSosPhone stay
-    ''' alive. Incoming calls and alarms later bring it back with Show.
+    ''' Closing by the user only hides the window and cancels the close, so this form and its
+    ''' mSosPhone stay alive. Incoming calls and alarms later bring it back with Show. Any other
+    ''' close, such as the application's exit, goes ahead.
     ''' </summary>
     Private Sub frmSosPhone_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Me.Hide()
-        e.Cancel = True
+        e.Cancel = e.CloseReason = CloseReason.UserClosing
 
     End Sub
 

@@ -36,6 +36,23 @@ Public Class PhoneWindowTests
     End Sub
 
     <Fact>
+    Public Sub AudioReactivationIsResentOnTheWindowsThread()
+        Using Fake As New FakePhone("127.0.0.43")
+            Dim Main As frmMain = Connected("127.0.0.43")
+            Dim Window As frmSosPhone = OpenWindow(Main, 0)
+            Dim Threads As New Concurrent.ConcurrentQueue(Of Integer)
+            AddHandler Window.mSosPhone.Log, Sub(S, E) If E.TxtLog = "Audio reactivation" Then Threads.Enqueue(Threading.Thread.CurrentThread.ManagedThreadId)
+            Click(Window.BtnAudioOn)
+            CType(GetType(ClassSosPhone).GetField("_ReactivationTimer", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Window.mSosPhone), Timers.Timer).Interval = 300
+            WaitFor(Function() Fake.Frames.Where(Function(F) F(1) = ORD_FON_ON).Count() >= 3, "two resent ORD_FON_ON")
+            Assert.Equal({Threading.Thread.CurrentThread.ManagedThreadId}, Threads.Distinct)
+            Window.mSosPhone.AudioOff(P_MAS)
+            Window.Hide()
+            Main.Hide()
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub HandsetChoiceKeepsExactlyOneCheckedAndAddressesTheOrders()
         Using Fake As New FakePhone("127.0.0.32")
             Dim Main As frmMain = Connected("127.0.0.32")
