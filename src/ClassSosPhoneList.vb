@@ -56,7 +56,11 @@ Public Class ClassSosPhoneList
             End If
 
             e.Graphics.DrawString(SosPhone.Name, FontItem, brushText, e.Bounds.X, e.Bounds.Y)
+            brushText.Dispose()
+            If FontItem IsNot Me.Font Then FontItem.Dispose()
         End If
+        Sf.Dispose()
+        g.Dispose()
 
     End Sub
     Private Sub myMeasureItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MeasureItemEventArgs) Handles MyBase.MeasureItem
@@ -76,6 +80,8 @@ Public Class ClassSosPhoneList
             h = g.MeasureString(pTexta, FontItem, 500, Sf).Height + 5
             e.ItemHeight = CInt(h)
         End If
+        Sf.Dispose()
+        g.Dispose()
     End Sub
     ''' <summary>
     ''' Can be called from connection event threads. Invoke moves the refresh to the UI thread and
