@@ -220,12 +220,12 @@ Public Class ClassSosPhone
 
     Public ReadOnly Property AudioTestResult() As String
         Get
-            ' 87 maps to OK and 88 to FAIL. Any other value, including 0 before a test completes,
-            ' shows ¿?.
+            ' TST_OK maps to OK and TST_FAIL to FAIL. Any other value, including 0 before a test
+            ' completes, shows ¿?.
             Select Case mAudioTestResult
-                Case 87
+                Case TST_OK
                     Return "OK"
-                Case 88
+                Case TST_FAIL
                     Return "FAIL"
                 Case Else
                     Return "¿?"
@@ -437,7 +437,7 @@ Public Class ClassSosPhone
         Dim Address As Byte = Message(0)
         Command = Message(1)
         ' RequiredLength guarantees every index read in the Select below exists. Commands reading
-        ' byte 3 need 4 bytes, and 137 reads byte 7 so it needs 8.
+        ' byte 3 need 4 bytes, and RES_TST_MAN reads byte 7 so it needs 8.
         If Length < RequiredLength(Command) Then
             OnLog("Message too short")
             Exit Sub
@@ -446,39 +446,39 @@ Public Class ClassSosPhone
         If UBound(Message, 1) > 1 Then MasterOrSlave = Message(2)
         ' Commands with no case here are ignored without a log entry.
         Select Case Command
-            Case 33
+            Case DEM_USE
                 Process_DEM_USE(MasterOrSlave)
-            Case 34
+            Case DEM_SER
                 Process_DEM_SER(MasterOrSlave)
-            Case 35
+            Case ENV_ALA
                 Process_ENV_ALA(Message(2), Message(3))
-            Case 141
+            Case ACK_VOZ_ON
                 Process_ACK_VOZ_ON(MasterOrSlave, Message(3))
-            Case 146
+            Case ACK_VOZ_OFF
                 Process_ACK_VOZ_OFF(MasterOrSlave)
-            Case 134
+            Case ACK_TON_ON
                 Process_ACK_TON_ON(MasterOrSlave)
-            Case 135
+            Case ACK_TON_OFF
                 Process_ACK_TON_OFF(MasterOrSlave)
-            Case 132
+            Case ACK_FON_ON
                 Process_ACK_FON_ON(MasterOrSlave)
-            Case 133
+            Case ACK_FON_OFF
                 Process_ACK_FON_OFF(MasterOrSlave, Message(3))
-            Case 139
+            Case ACK_ESC_IO
                 Process_ACK_ESC_IO()
-            Case 140
+            Case ACK_LEC_IO
                 Process_ACK_LEC_IO(Message(3))
-            Case 142
+            Case ACK_ADJ_VOL
                 Process_ACK_ADJ_VOL(Message(3))
-            Case 137
+            Case RES_TST_MAN
                 Process_RES_TST_MAN(Message(2), Message(3), Message(6), Message(7))
-            Case 136
+            Case RES_TST_FON
                 Process_RES_TST_FON(MasterOrSlave, Message(3))
-            Case 2
+            Case ACK_ECO_ON
                 Process_ACK_ECO_ON()
-            Case 4
+            Case ACK_ECO_OFF
                 Process_ACK_ECO_OFF()
-            Case 8
+            Case ACK_ADJ_MIC
                 Process_ACK_ADJ_MIC(Message(3))
         End Select
     End Sub
@@ -488,9 +488,9 @@ Public Class ClassSosPhone
     ''' </summary>
     Private Function RequiredLength(ByVal Command As Byte) As Integer
         Select Case Command
-            Case 137
+            Case RES_TST_MAN
                 Return 8
-            Case 35, 141, 133, 140, 142, 136, 8
+            Case ENV_ALA, ACK_VOZ_ON, ACK_FON_OFF, ACK_LEC_IO, ACK_ADJ_VOL, RES_TST_FON, ACK_ADJ_MIC
                 Return 4
             Case Else
                 Return 2
@@ -502,9 +502,9 @@ Public Class ClassSosPhone
         Dim Phone As String
         ' The call is acknowledged directly with SendMessage, without waiting for a reply or
         ' retrying.
-        SendMessage(129, MasterOrSlave, 0)
-        ' 145 identifies the slave phone; any other value is reported as master.
-        If MasterOrSlave = 145 Then
+        SendMessage(ACK_DEM_USE, MasterOrSlave, 0)
+        ' P_ESC identifies the slave phone; any other value is reported as master.
+        If MasterOrSlave = P_ESC Then
             Phone = "slave"
         Else
             Phone = "master"
@@ -516,8 +516,8 @@ Public Class ClassSosPhone
     Private Sub Process_DEM_SER(ByVal MasterOrSlave As Byte)
         mStatus = Status.Received_DEM_SER
         Dim Phone As String
-        SendMessage(130, MasterOrSlave, 0)
-        If MasterOrSlave = 145 Then
+        SendMessage(ACK_DEM_SER, MasterOrSlave, 0)
+        If MasterOrSlave = P_ESC Then
             Phone = "slave"
         Else
             Phone = "master"
@@ -528,7 +528,7 @@ Public Class ClassSosPhone
 
     Private Sub Process_ENV_ALA(ByVal AL_M As Byte, ByVal AL_E As Byte)
         ' The alarm acknowledgement carries no phone byte, since 255 is passed.
-        SendMessage(131, 255)
+        SendMessage(ACK_ENV_ALA, 255)
         OnLog("Alarms received")
         ' These bytes hold the bit flags read by LowBattery, PowerFail and the door, audio, tone
         ' and message properties.
@@ -546,7 +546,7 @@ Public Class ClassSosPhone
     Private Sub Process_ACK_FON_OFF(ByVal MasterOrSlave As Byte, ByVal Success As Byte)
         mStatus = Status.Received_ACK_FON_OFF
         Dim Result As String
-        If Success = 1 Then
+        If Success = FON_OFF_OK Then
             Result = " Audio closed"
         Else
             Result = " Audio NOT closed"
@@ -630,25 +630,25 @@ Public Class ClassSosPhone
     Public Sub AudioMessageOn(ByVal Type As AudioMessageType, ByVal MasterOrSlave As Byte)
         Dim MessageCode As Byte
         ' Any other Type leaves MessageCode at 0.
-        If Type = AudioMessageType.OutOfService Then MessageCode = 85
-        If Type = AudioMessageType.ReceivedCall Then MessageCode = 86
-        If Not MessageSent(74, MasterOrSlave, MessageCode) Then OnLog("Audio message on failed!")
+        If Type = AudioMessageType.OutOfService Then MessageCode = MEN_FUE_SER
+        If Type = AudioMessageType.ReceivedCall Then MessageCode = MEN_LLA_ESP
+        If Not MessageSent(ORD_VOZ_ON, MasterOrSlave, MessageCode) Then OnLog("Audio message on failed!")
     End Sub
 
     Public Sub AudioMessageOff(ByVal MasterOrSlave As Byte)
-        If Not MessageSent(75, MasterOrSlave) Then OnLog("Audio message off failed!")
+        If Not MessageSent(ORD_VOZ_OFF, MasterOrSlave) Then OnLog("Audio message off failed!")
     End Sub
 
     Public Sub ToneOn(ByVal MasterOrSlave As Byte, ByVal Type As ToneType)
         Dim ToneCode As Byte
         ' Any other Type leaves ToneCode at 0.
-        If Type = ToneType.Occupied Then ToneCode = 84
-        If Type = ToneType.Ringing Then ToneCode = 83
-        If Not MessageSent(67, MasterOrSlave, ToneCode) Then OnLog("ToneOn failed!")
+        If Type = ToneType.Occupied Then ToneCode = T_COM
+        If Type = ToneType.Ringing Then ToneCode = T_LLA
+        If Not MessageSent(ORD_TON_ON, MasterOrSlave, ToneCode) Then OnLog("ToneOn failed!")
     End Sub
 
     Public Sub ToneOff(ByVal MasterOrSlave As Byte)
-        If Not MessageSent(68, MasterOrSlave) Then OnLog("ToneOff failed!")
+        If Not MessageSent(ORD_TON_OFF, MasterOrSlave) Then OnLog("ToneOff failed!")
     End Sub
 
     Public Sub AudioOn(ByVal MasterOrSlave As Byte)
@@ -662,10 +662,10 @@ Public Class ClassSosPhone
         ' ORD_FON_ON data is the four local IP bytes plus two port bytes, giving an 11-byte frame.
         Dim PortHigh As Byte = 85
         Dim PortLow As Byte = 85
-        If MessageSent(65, MasterOrSlave, IPBytes(0), IPBytes(1), IPBytes(2), IPBytes(3), PortLow, PortHigh) Then
+        If MessageSent(ORD_FON_ON, MasterOrSlave, IPBytes(0), IPBytes(1), IPBytes(2), IPBytes(3), PortLow, PortHigh) Then
             mStatus = Status.AudioOn
             ' The same ORD_FON_ON is resent every mAudioReactivationTime ms while audio stays on.
-            ReactivationTimer.Configure(65, MasterOrSlave, IPBytes(0), IPBytes(1), IPBytes(2), IPBytes(3), PortHigh, PortLow)
+            ReactivationTimer.Configure(ORD_FON_ON, MasterOrSlave, IPBytes(0), IPBytes(1), IPBytes(2), IPBytes(3), PortHigh, PortLow)
             ReactivationTimer.TxtLog = "Audio reactivation"
             ReactivationTimer.Start()
             AudioWindow.Show()
@@ -682,40 +682,40 @@ Public Class ClassSosPhone
         AudioWindow.AudioStop()
         AudioWindow.Hide()
         ReactivationTimer.Stop()
-        If Not MessageSent(66, MasterOrSlave) Then OnLog("AudioOff failed!")
+        If Not MessageSent(ORD_FON_OFF, MasterOrSlave) Then OnLog("AudioOff failed!")
     End Sub
 
     Public Sub MaitenanceTest()
-        If Not MessageSent(70, 255) Then OnLog("MaitenanceTest failed!")
+        If Not MessageSent(ORD_TST_MAN, 255) Then OnLog("MaitenanceTest failed!")
     End Sub
 
     Public Sub AudioTest(ByVal MasterOrSlave As Byte)
-        If Not MessageSent(69, MasterOrSlave) Then OnLog("Audio Test failed!")
+        If Not MessageSent(ORD_TST_FON, MasterOrSlave) Then OnLog("Audio Test failed!")
     End Sub
 
     Public Sub WriteAuxiliaryPort(ByVal Data As Byte)
         ' Address 0 is sent as a phone byte, unlike the 255 used for the maintenance test.
-        If Not MessageSent(72, 0, Data) Then OnLog("Write to Auxiliary Port failed")
+        If Not MessageSent(ORD_ESC_IO, 0, Data) Then OnLog("Write to Auxiliary Port failed")
     End Sub
 
     Public Sub ReadAuxiliaryPort()
-        If Not MessageSent(73, 0) Then OnLog("Read from auxilary port failed")
+        If Not MessageSent(ORD_LEC_IO, 0) Then OnLog("Read from auxilary port failed")
     End Sub
 
     Public Sub ChangeOutputVolume(ByVal MasterOrSlave As Byte, ByVal Volume As Byte)
-        If Not MessageSent(76, MasterOrSlave, Volume) Then OnLog("Cahnge output volume failed!")
+        If Not MessageSent(ORD_ADJ_VOL, MasterOrSlave, Volume) Then OnLog("Cahnge output volume failed!")
     End Sub
 
     Public Sub EchoCancellerOn()
-        If Not MessageSent(1, 0) Then OnLog("Echo canceller on failed!")
+        If Not MessageSent(ORD_ECO_ON, 0) Then OnLog("Echo canceller on failed!")
     End Sub
 
     Public Sub EchoCancellerOff()
-        If Not MessageSent(3, 0) Then OnLog("Echo canceller off failed")
+        If Not MessageSent(ORD_ECO_OFF, 0) Then OnLog("Echo canceller off failed")
     End Sub
 
     Public Sub ChangeMicVolume(ByVal MasterOrSlave As Byte, ByVal Volume As Byte)
-        If Not MessageSent(7, MasterOrSlave, Volume) Then OnLog("Change mic volume failed!")
+        If Not MessageSent(ORD_ADJ_MIC, MasterOrSlave, Volume) Then OnLog("Change mic volume failed!")
     End Sub
 
     ''' <summary>
@@ -734,72 +734,72 @@ Public Class ClassSosPhone
         ExpectedName = ""
 
         Select Case Command
-            Case 66
+            Case ORD_FON_OFF
                 mStatus = Status.Sent_ORD_FON_OFF
                 ExpectedStatus = Status.Received_ACK_FON_OFF
                 SentName = "ORD_FON_OFF"
                 ExpectedName = "ACK_FON_OFF"
-            Case 65
+            Case ORD_FON_ON
                 mStatus = Status.Sent_ORD_FON_ON
                 ExpectedStatus = Status.Received_ACK_FON_ON
                 SentName = "ORD_FON_ON"
                 ExpectedName = "ACK_FON_ON"
-            Case 68
+            Case ORD_TON_OFF
                 mStatus = Status.Sent_ORD_TON_OFF
                 ExpectedStatus = Status.Received_ACK_TON_OFF
                 SentName = "ORD_TON_OFF"
                 ExpectedName = "ACK_tON_OFF"
-            Case 67
+            Case ORD_TON_ON
                 mStatus = Status.Sent_ORD_TON_ON
                 ExpectedStatus = Status.Received_ACK_TON_ON
                 SentName = "ORD_TON_ON"
                 ExpectedName = "ACK_TON_ON"
-            Case 69
+            Case ORD_TST_FON
                 mStatus = Status.Sent_ORD_TST_FON
                 ExpectedStatus = Status.Received_RES_TST_FON
                 SentName = "ORD_TST_FON"
                 ExpectedName = "RES_TST_FON"
-            Case 75
+            Case ORD_VOZ_OFF
                 mStatus = Status.Sent_ORD_VOZ_OFF
                 ExpectedStatus = Status.Received_ACK_VOZ_OFF
                 SentName = "ORD_VOZ_OFF"
                 ExpectedName = "ACK_VOZ_OFF"
-            Case 74
+            Case ORD_VOZ_ON
                 mStatus = Status.Sent_ORD_VOZ_ON
                 ExpectedStatus = Status.Received_ACK_VOZ_ON
                 SentName = "ORD_VOZ_ON"
                 ExpectedName = "ACK_VOZ_ON"
-            Case 76
+            Case ORD_ADJ_VOL
                 mStatus = Status.Sent_ORD_ADJ_VOL
                 ExpectedStatus = Status.Received_ACK_ADJ_VOL
                 SentName = "ORD_ADJ_VOL"
                 ExpectedName = "ACK_ADJ_VOL"
-            Case 72
+            Case ORD_ESC_IO
                 mStatus = Status.Sent_ORD_ESC_IO
                 ExpectedStatus = Status.Received_ACK_ESC_IO
                 SentName = "ORD_ESC_IO"
                 ExpectedName = "ACK_ESC_IO"
-            Case 73
+            Case ORD_LEC_IO
                 mStatus = Status.Sent_ORD_LEC_IO
                 ExpectedStatus = Status.Received_ACK_LEC_IO
                 SentName = "ORD_LEC_IO"
                 ExpectedName = "ACK_LEC_IO"
-            Case 70
+            Case ORD_TST_MAN
                 mStatus = Status.Sent_ORD_TST_MAN
                 ExpectedStatus = Status.Received_RES_TST_MAN
                 SentName = "ORD_TST_MAN"
                 ExpectedName = "RES_TST_MAN"
-            Case 1
+            Case ORD_ECO_ON
                 mStatus = Status.Sent_ORD_ECO_ON
                 ExpectedStatus = Status.Received_ACK_ECO_ON
                 SentName = "ORD_ECO_ON"
                 ExpectedName = "ACK_ECO_ON"
-            Case 3
+            Case ORD_ECO_OFF
                 mStatus = Status.Sent_ORD_ECO_OFF
                 ExpectedStatus = Status.Received_ACK_ECO_OFF
                 SentName = "ORD_ECO_OFF"
                 ExpectedName = "ACK_ECO_OFF"
-            Case 7
+            Case ORD_ADJ_MIC
                 mStatus = Status.Sent_ORD_ADJ_MIC
                 ExpectedStatus = Status.Received_ACK_ADJ_MIC
                 SentName = "ORD_ADJ_MIC"

@@ -229,8 +229,8 @@ Public Class frmSosPhone
     Private Sub mSosPhone_AudioTestResult(ByVal sender As Object, ByVal e As ByteEventArgs) Handles mSosPhone.AudioTestCompleted
         Dim mDelegate As New AudioTestLedChangeCallback(AddressOf Me.LedAudioTestChange)
         Dim LedColor As String
-        ' Only the exact byte &H57 shows the green LED. Any other result shows red.
-        If e.Data = CByte(&H57) Then
+        ' Only the exact byte TST_OK shows the green LED. Any other result shows red.
+        If e.Data = TST_OK Then
             LedColor = "Verde"
         Else : LedColor = "Rojo"
         End If
@@ -328,10 +328,10 @@ Public Class frmSosPhone
             ' again.
             Me.Show()
             Me.TabOrdenes.SelectedTab = Me.TabOrdenesFonia
-            ' A MasterSlave byte that is neither &H90 nor &H91 leaves both boxes unchecked. Later
+            ' A MasterSlave byte that is neither P_MAS nor P_ESC leaves both boxes unchecked. Later
             ' commands then go to the slave.
-            Me.ChkMaster.Checked = MasterSlave = CByte(&H90)
-            Me.ChkSlave.Checked = MasterSlave = CByte(&H91)
+            Me.ChkMaster.Checked = MasterSlave = P_MAS
+            Me.ChkSlave.Checked = MasterSlave = P_ESC
             Me.lblIncomingCall.Text = Kind & " incoming Call !"
             Me.lblIncomingCall.Visible = True
             Me.TimerFlashLabel.Enabled = True
@@ -384,7 +384,7 @@ Public Class frmSosPhone
 
         Dim MasterOSlave As Byte = Me.MasterOrSlave
 
-        If MasterOSlave = CByte(&H90) Then
+        If MasterOSlave = P_MAS Then
             If Me.mSosPhone.MasterVolume >= 1 And Me.mSosPhone.MasterVolume <= 7 Then
                 Me.SliderVolOut.Value = Me.mSosPhone.MasterVolume
                 Me.LblVolOut.Text = Me.mSosPhone.MasterVolume.ToString
@@ -416,15 +416,15 @@ Public Class frmSosPhone
 #End Region
 
     ''' <summary>
-    ''' Every command gets its handset from here. &amp;H90 means the master is checked and &amp;H91
+    ''' Every command gets its handset from here. P_MAS means the master is checked and P_ESC
     ''' means anything else, so with neither box checked the slave is addressed.
     ''' IncomingCallResponse and SliderVolumeRefresh compare against the same two codes.
     ''' </summary>
     Private Function MasterOrSlave() As Byte
         If Me.ChkMaster.Checked Then
-            Return CByte(&H90)
+            Return P_MAS
         Else
-            Return CByte(&H91)
+            Return P_ESC
         End If
     End Function
 
