@@ -108,18 +108,18 @@ Public Class ClassRTPAgent
 
     Private Sub CreateRTPHeader(ByRef RTP_Buf() As Byte, ByVal Sequence As UInt32, ByVal TimeStamp As UInt32)
         ' Creates the RTP Header
-        RTP_Buf(0) = CType(128, Byte)                 ' V, P, X, CC
-        RTP_Buf(1) = CType(8, Byte)                   ' M, PT (Payload Type = 8 -> PCMA)
+        RTP_Buf(0) = 128                 ' V, P, X, CC
+        RTP_Buf(1) = 8                   ' M, PT (Payload Type = 8 -> PCMA)
         RTP_Buf(2) = CType((Sequence >> 8) And &HFF, Byte)
         RTP_Buf(3) = CType(Sequence And &HFF, Byte)
         RTP_Buf(4) = CType((TimeStamp >> 24) And &HFF, Byte)
         RTP_Buf(5) = CType((TimeStamp >> 16) And &HFF, Byte)
         RTP_Buf(6) = CType((TimeStamp >> 8) And &HFF, Byte)
         RTP_Buf(7) = CType(TimeStamp And &HFF, Byte)
-        RTP_Buf(8) = CType(18, Byte)
-        RTP_Buf(9) = CType(52, Byte)
-        RTP_Buf(10) = CType(86, Byte)
-        RTP_Buf(11) = CType(120, Byte)
+        RTP_Buf(8) = 18
+        RTP_Buf(9) = 52
+        RTP_Buf(10) = 86
+        RTP_Buf(11) = 120
     End Sub
 
     Private Function PCM_to_G711_A(ByVal PCMSample As Short) As Byte
@@ -168,7 +168,7 @@ Public Class ClassRTPAgent
         G711Sample = CType(G711Sample And 127, Byte)
         If G711Sample >= 32 Then
             Mantissa = CType(Mantissa Or 256, Short)
-            Exponent = CType(CType(CType(G711Sample >> 4, UInt32), UInt16) - 1, UInt16)
+            Exponent = CType((G711Sample >> 4) - 1, UInt16)
             Mantissa = CType(Mantissa << (Exponent And 15), Short)
         End If
         If Sign = 0 Then

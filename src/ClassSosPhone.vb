@@ -84,7 +84,7 @@ Public Class ClassSosPhone
     ''' <summary>
     ''' Total sends per command, counting the first one.
     ''' </summary>
-    Private Const MaxtemptsNumer As Byte = 3
+    Private Const MaxAttemptsNumber As Byte = 3
     ''' <summary>
     ''' Milliseconds, because it is used as the System.Timers.Timer interval; 60000 is one minute.
     ''' </summary>
@@ -98,7 +98,7 @@ Public Class ClassSosPhone
     Private mTryingToConnect As Boolean
     Private mStatus As Status
     Private mUpdatedAlarms As Boolean
-    Private mMasterPhoneSatatus As Byte
+    Private mMasterPhoneStatus As Byte
     Private mSlavePhoneStatus As Byte
     Private mMasterPhoneVolume As Byte
     Private mSlavePhoneVolume As Byte
@@ -150,37 +150,37 @@ Public Class ClassSosPhone
     ''' </summary>
     Public ReadOnly Property LowBattery() As Boolean
         Get
-            Return (mMasterPhoneSatatus And 64) <> 0
+            Return (mMasterPhoneStatus And 64) <> 0
         End Get
     End Property
 
     Public ReadOnly Property PowerFail() As Boolean
         Get
-            Return (mMasterPhoneSatatus And 8) <> 0
+            Return (mMasterPhoneStatus And 8) <> 0
         End Get
     End Property
 
     Public ReadOnly Property MasterDoorAlarm() As Boolean
         Get
-            Return (mMasterPhoneSatatus And 32) <> 0
+            Return (mMasterPhoneStatus And 32) <> 0
         End Get
     End Property
 
     Public ReadOnly Property MasterAudioOn() As Boolean
         Get
-            Return (mMasterPhoneSatatus And 4) <> 0
+            Return (mMasterPhoneStatus And 4) <> 0
         End Get
     End Property
 
     Public ReadOnly Property MasterToneOn() As Boolean
         Get
-            Return (mMasterPhoneSatatus And 2) <> 0
+            Return (mMasterPhoneStatus And 2) <> 0
         End Get
     End Property
 
     Public ReadOnly Property MasterAudioMessageOn() As Boolean
         Get
-            Return (mMasterPhoneSatatus And 1) <> 0
+            Return (mMasterPhoneStatus And 1) <> 0
         End Get
     End Property
 
@@ -532,7 +532,7 @@ Public Class ClassSosPhone
         OnLog("Alarms received")
         ' These bytes hold the bit flags read by LowBattery, PowerFail and the door, audio, tone
         ' and message properties.
-        mMasterPhoneSatatus = AL_M
+        mMasterPhoneStatus = AL_M
         mSlavePhoneStatus = AL_E
         mUpdatedAlarms = True
         OnAlarmsReceived()
@@ -594,7 +594,7 @@ Public Class ClassSosPhone
     Private Sub Process_RES_TST_MAN(ByVal MasterStatus As Byte, ByVal SlaveStatus As Byte, ByVal MasterVolume As Byte, ByVal SlaveVolume As Byte)
         OnLog("Received RES_TST_MAN")
         mStatus = Status.Received_RES_TST_MAN
-        mMasterPhoneSatatus = MasterStatus
+        mMasterPhoneStatus = MasterStatus
         mSlavePhoneStatus = SlaveStatus
         mMasterPhoneVolume = MasterVolume
         mSlavePhoneVolume = SlaveVolume
@@ -720,7 +720,7 @@ Public Class ClassSosPhone
 
     ''' <summary>
     ''' Sends a command and blocks until the receive handlers set mStatus to the matching Received_
-    ''' state, resending up to MaxtemptsNumer times. Worst case is about 3 x 5 = 15 s before
+    ''' state, resending up to MaxAttemptsNumber times. Worst case is about 3 x 5 = 15 s before
     ''' returning False. A command with no case below leaves ExpectedStatus at Standby and SentName
     ''' empty.
     ''' </summary>
@@ -824,10 +824,10 @@ Public Class ClassSosPhone
             If Success Then Exit Do
             OnLog("Timeout waiting " & ExpectedName)
             Attempt = CByte(Attempt + 1)
-        Loop While Attempt <= MaxtemptsNumer
+        Loop While Attempt <= MaxAttemptsNumber
 
         If Not Success Then
-            OnLog("No response to " & SentName & " after " & MaxtemptsNumer.ToString() & " attepmpts.")
+            OnLog("No response to " & SentName & " after " & MaxAttemptsNumber.ToString() & " attepmpts.")
         End If
         Return Success
     End Function

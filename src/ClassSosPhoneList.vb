@@ -17,17 +17,11 @@ Public Class ClassSosPhoneList
 
 
     Private Sub myDrawItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.DrawItemEventArgs) Handles MyBase.DrawItem
-        Dim g As Graphics
         Dim FontItem As Font
-        Dim Sf As StringFormat
-        Dim pTexta As String
         Dim brushText As Brush
-        g = Graphics.FromHwnd(Me.Handle)
-        Sf = New StringFormat(StringFormat.GenericTypographic)
         ' Index is -1 when the list has no items.
         If e.Index >= 0 AndAlso Me.Items.Count >= (e.Index + 1) Then
             Dim SosPhone As ClassSosPhone = CType(Me.Items(e.Index), ClassSosPhone)
-            pTexta = SosPhone.Name
             e.DrawBackground()
             e.DrawFocusRectangle()
 
@@ -59,8 +53,6 @@ Public Class ClassSosPhoneList
             brushText.Dispose()
             If FontItem IsNot Me.Font Then FontItem.Dispose()
         End If
-        Sf.Dispose()
-        g.Dispose()
 
     End Sub
     Private Sub myMeasureItem(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MeasureItemEventArgs) Handles MyBase.MeasureItem

@@ -119,8 +119,7 @@ Public Class ClassTCPClient
         mTimerPing.Interval = CheckingTime
         Dim myCallback As AsyncCallback = New AsyncCallback(AddressOf Me.OnEndTryingConnection)
 
-        Dim Ar As IAsyncResult
-        Ar = mTcpClient.BeginConnect(HostIP, CInt(HostPort), myCallback, New Object)
+        mTcpClient.BeginConnect(HostIP, CInt(HostPort), myCallback, New Object)
     End Sub
     Public Sub Disconnect()
 

@@ -30,9 +30,7 @@ Public Class frmMain
     End Sub
 
     Private Sub Form_HelpButtonClicked(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles Me.HelpButtonClicked
-        Dim AboutWindow As New Form()
-        AboutWindow = AboutBox
-        AboutWindow.ShowDialog()
+        AboutBox.ShowDialog()
 
         ' Cancelling stops the form from entering help-cursor mode after the about box.
         e.Cancel = True

@@ -175,11 +175,11 @@ Public Class frmSosPhone
     End Sub
 
     ''' <summary>
-    ''' This handles Click, not CheckedChanged. With AutoCheck off, clicking never toggles the box
-    ''' by itself. Clicking the handset that is already selected does nothing. Clicking the other
-    ''' one selects it and clears this one, so exactly one of the pair stays checked.
+    ''' With AutoCheck off, clicking never toggles the box by itself. Clicking the handset that is
+    ''' already selected does nothing. Clicking the other one selects it and clears this one, so
+    ''' exactly one of the pair stays checked.
     ''' </summary>
-    Private Sub ChkMaster_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ChkMaster.Click
+    Private Sub ChkMaster_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ChkMaster.Click
         If Not Me.ChkMaster.Checked Then
             Me.ChkMaster.Checked = True
             Me.ChkSlave.Checked = Not Me.ChkMaster.Checked
@@ -192,7 +192,7 @@ Public Class frmSosPhone
     ''' <summary>
     ''' This is the mirror of ChkMaster's handler and keeps the same one-of-two rule.
     ''' </summary>
-    Private Sub ChkSlave_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles ChkSlave.Click
+    Private Sub ChkSlave_Click(ByVal sender As Object, ByVal e As EventArgs) Handles ChkSlave.Click
         If Not Me.ChkSlave.Checked Then
             Me.ChkSlave.Checked = True
             Me.ChkMaster.Checked = Not Me.ChkSlave.Checked
@@ -382,9 +382,7 @@ Public Class frmSosPhone
     ''' </summary>
     Private Sub SliderVolumeRefresh()
 
-        Dim MasterOSlave As Byte = Me.MasterOrSlave
-
-        If MasterOSlave = P_MAS Then
+        If Me.MasterOrSlave = P_MAS Then
             If Me.mSosPhone.MasterVolume >= 1 And Me.mSosPhone.MasterVolume <= 7 Then
                 Me.SliderVolOut.Value = Me.mSosPhone.MasterVolume
                 Me.LblVolOut.Text = Me.mSosPhone.MasterVolume.ToString
