@@ -43,9 +43,9 @@ Public Class frmSosPhone
 
     Protected Overridable Sub OnLog(ByVal Txt As String)
 
-        Dim an As New TxtEventArgs
-        an.TxtLog = Txt
-        RaiseEvent Log(Me, an)
+        Dim e As New TxtEventArgs
+        e.TxtLog = Txt
+        RaiseEvent Log(Me, e)
     End Sub
 
     Protected Overridable Sub OnConnectionSuccessful()
